@@ -185,7 +185,6 @@ Partial Class Form1
         'FolderBrowserDialog
         '
         Me.FolderBrowserDialog.Description = "Where to save your file?"
-        Me.FolderBrowserDialog.UseDescriptionForTitle = True
         '
         'Form1
         '
