@@ -20,6 +20,7 @@ Public Class Form1
         If e.Button = MouseButtons.Left AndAlso OpenFileDialog.ShowDialog() = DialogResult.OK Then
             ' Each load replaces the whole grid rather than merging into it.
             dgEntries.Rows.Clear()
+            btnConvert.Enabled = False
 
             ' This is decided by file name, not content. Any name without ".xml" is parsed as
             ' SDR++ JSON.
@@ -33,8 +34,9 @@ Public Class Form1
 
                     Dim strJDoc = JsonConvert.SerializeXmlNode(doc)
                     ' Repeated MemoryEntry elements become a JSON array, which is indexed by
-                    ' position below.
+                    ' position below. A single entry becomes an object, so it is wrapped in one.
                     Dim objDoc = JObject.Parse(strJDoc)("ArrayOfMemoryEntry")("MemoryEntry")
+                    If TypeOf objDoc Is JObject Then objDoc = New JArray(objDoc)
 
                     For intNode As Integer = 0 To objDoc.Count - 1
                         'Need to prevent recursion... :/
@@ -67,6 +69,7 @@ Public Class Form1
                     blnInserting = False
 
                 Catch ex As Exception
+                    blnInserting = False
                     MsgBox("File is not a valid SDR Sharp Frequency XML file", MsgBoxStyle.ApplicationModal, strAppTitle)
                 End Try
             Else
@@ -111,6 +114,7 @@ Public Class Form1
                         blnInserting = False
                     End If
                 Catch ex As Exception
+                    blnInserting = False
                     MsgBox("File is not a valid SDR++ Frequency JSON file", MsgBoxStyle.ApplicationModal, strAppTitle)
                 End Try
             End If
@@ -193,7 +197,7 @@ Public Class Form1
     ''' </summary>
     Function getTagValue(strChannelName As String, strFrequency As String, intRowIndex As Integer)
         For intRow = 0 To dgEntries.RowCount - 1
-            If CStr(dgEntries.Rows(intRow).Cells(1).Value) = strChannelName AndAlso intRow <> intRowIndex Then
+            If Convert.ToString(dgEntries.Rows(intRow).Cells(1).Value) = strChannelName AndAlso intRow <> intRowIndex Then
                 Return strChannelName & " (" & strFrequency & ")"
             End If
         Next
@@ -205,7 +209,7 @@ Public Class Form1
         If blnInserting = False Then
             ' Excludes its own row, so an unchanged unique name does not match itself. Only this
             ' row's tag is refreshed, and other rows keep theirs.
-            Dim strFormattedName As String = getTagValue(dgEntries.Rows(e.RowIndex).Cells(1).Value.ToString, dgEntries.Rows(e.RowIndex).Cells(2).Value.ToString, e.RowIndex)
+            Dim strFormattedName As String = getTagValue(Convert.ToString(dgEntries.Rows(e.RowIndex).Cells(1).Value), Convert.ToString(dgEntries.Rows(e.RowIndex).Cells(2).Value), e.RowIndex)
             dgEntries.Rows(e.RowIndex).Tag = strFormattedName
         End If
     End Sub
@@ -236,7 +240,7 @@ Public Class Form1
 
             For Each group In listGroups
                 'List name
-                strJSON.Append(Chr(34) & group & Chr(34) & ": {")
+                strJSON.Append(JsonConvert.ToString(group) & ": {")
                 strJSON.Append(Chr(34) & "bookmarks" & Chr(34) & ": {")
 
                 For Each row In dgEntries.Rows
@@ -244,7 +248,7 @@ Public Class Form1
                         ' The bookmark key comes from the row Tag, not the Channel Name cell. The
                         ' Tag is only set by an XML load or an edit, so repeated names stay unique
                         ' keys within a group.
-                        strJSON.Append(Chr(34) & row.tag & Chr(34) & ": {")
+                        strJSON.Append(JsonConvert.ToString(CStr(row.tag)) & ": {")
                         ' Bandwidth and frequency are written unquoted, as raw cell text, so they
                         ' must be numeric.
                         strJSON.Append(Chr(34) & "bandwidth" & Chr(34) & ": " & row.cells(4).value & ",")
@@ -263,7 +267,7 @@ Public Class Form1
             'Dump the last comma...
             strJSON.Remove(strJSON.Length - 1, 1)
             strJSON.Append("},")
-            strJSON.Append(Chr(34) & "selectedList" & Chr(34) & ": " & Chr(34) & listGroups(0) & Chr(34) & "}")
+            strJSON.Append(Chr(34) & "selectedList" & Chr(34) & ": " & JsonConvert.ToString(listGroups(0)) & "}")
 
             JsonConvert.SerializeObject(strJSON)
 
@@ -287,7 +291,9 @@ Public Class Form1
                 y.WriteLine(strJSON.ToString)
                 y.Close()
             Catch ex As Exception
-                MsgBox("File error!", MsgBoxStyle.ApplicationModal, strAppTitle)
+                MsgBox("File error! " & ex.Message, MsgBoxStyle.ApplicationModal, strAppTitle)
+                lblStatus.Text = "Status: Ready to Convert..."
+                Return
             End Try
 
             lblStatus.Text = "Status: Done!"
@@ -319,9 +325,9 @@ Public Class Form1
                 ' defaults.
                 strXML.Append("<IsFavourite>false</IsFavourite>")
                 strXML.Append(vbCrLf)
-                strXML.Append("<Name>" & row.cells(1).value & "</Name>")
+                strXML.Append("<Name>" & System.Security.SecurityElement.Escape(Convert.ToString(row.cells(1).value)) & "</Name>")
                 strXML.Append(vbCrLf)
-                strXML.Append("<GroupName>" & row.cells(0).value & "</GroupName>")
+                strXML.Append("<GroupName>" & System.Security.SecurityElement.Escape(Convert.ToString(row.cells(0).value)) & "</GroupName>")
                 strXML.Append(vbCrLf)
                 strXML.Append("<Frequency>" & row.cells(2).value & "</Frequency>")
                 strXML.Append(vbCrLf)
@@ -353,7 +359,9 @@ Public Class Form1
                 y.WriteLine(strXML.ToString)
                 y.Close()
             Catch ex As Exception
-                MsgBox("File error!", MsgBoxStyle.ApplicationModal, strAppTitle)
+                MsgBox("File error! " & ex.Message, MsgBoxStyle.ApplicationModal, strAppTitle)
+                lblStatus.Text = "Status: Ready to Convert..."
+                Return
             End Try
 
             lblStatus.Text = "Status: Done!"

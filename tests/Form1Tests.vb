@@ -54,14 +54,14 @@ Public Class Form1Tests
         Using program As New ProgramWindow
             program.LoadFile(program.WriteFile("frequency_manager_config.json",
                 "{""lists"": {""Air"": {""bookmarks"": {""Tower"": {""bandwidth"": 8000, ""frequency"": 118100000, ""mode"": 2}}}," &
-                """Ham"": {""bookmarks"": {""Net"": {""bandwidth"": 2800, ""frequency"": 7100000, ""mode"": 6}}}}}"))
+                """Ham & CB"": {""bookmarks"": {""Net <40m>"": {""bandwidth"": 2800, ""frequency"": 7100000, ""mode"": 6}}}}}"))
             program.ConvertIntoDesktop()
             program.AnswerMessage(AppMessage)
 
             Dim entries = XDocument.Load(Path.Combine(program.Desktop, "frequencies.xml")).Root.Elements("MemoryEntry").ToList()
             Assert.Equal(2, entries.Count)
-            Dim net = entries.Single(Function(entry) entry.Element("Name").Value = "Net")
-            Assert.Equal({"Ham", "7100000", "LSB", "2800"}, {"GroupName", "Frequency", "DetectorType", "FilterBandwidth"}.Select(Function(field) net.Element(field).Value))
+            Dim net = entries.Single(Function(entry) entry.Element("Name").Value = "Net <40m>")
+            Assert.Equal({"Ham & CB", "7100000", "LSB", "2800"}, {"GroupName", "Frequency", "DetectorType", "FilterBandwidth"}.Select(Function(field) net.Element(field).Value))
         End Using
     End Sub
 
@@ -82,7 +82,8 @@ Public Class Form1Tests
     Public Sub ExistingOutputIsMovedToADatedBackup()
         Using program As New ProgramWindow
             File.WriteAllText(Path.Combine(program.Desktop, "frequency_manager_config.json"), "old")
-            program.LoadFile(program.WriteFile("frequencies.xml", TwoTowers))
+            ' A file with a single entry loads too.
+            program.LoadFile(program.WriteFile("frequencies.xml", <ArrayOfMemoryEntry><%= MemoryEntry("Air", "Tower", 118100000, "AM", 8000) %></ArrayOfMemoryEntry>.ToString()))
             program.ConvertIntoDesktop()
             program.AnswerMessage("^SDRSharptoSDR$")
             program.AnswerMessage(AppMessage)
@@ -90,19 +91,20 @@ Public Class Form1Tests
             Dim backup As String = Directory.GetFiles(program.Desktop, "frequency_manager_config_*.json").Single()
             Assert.Matches("frequency_manager_config_\d\d-\d\d-\d{4}_\d{6}\.json$", backup)
             Assert.Equal("old", File.ReadAllText(backup))
-            Assert.NotNull(JObject.Parse(File.ReadAllText(Path.Combine(program.Desktop, "frequency_manager_config.json")))("lists")("Air"))
+            Assert.NotNull(JObject.Parse(File.ReadAllText(Path.Combine(program.Desktop, "frequency_manager_config.json")))("lists")("Air")("bookmarks")("Tower"))
         End Using
     End Sub
 
     <Fact>
     Public Sub InvalidFilesAreReportedAndLeaveTheGridEmpty()
         Using program As New ProgramWindow
+            program.LoadFile(program.WriteFile("frequencies.xml", TwoTowers))
             program.LoadFile(program.WriteFile("frequencies.xml", "<ArrayOfMemoryEntry><MemoryEntry>"))
             program.AnswerMessage(AppMessage)
             program.LoadFile(program.WriteFile("frequency_manager_config.json", "{""lists"": {""Air"": "))
             program.AnswerMessage(AppMessage)
 
-            ' With no rows Convert File stays disabled, so a click opens no folder dialog.
+            ' With no rows Convert File is disabled, so a click opens no folder dialog.
             program.ClickConvert()
             Assert.Equal("", program.FindWindow("^Browse For Folder$", 3000))
         End Using
