@@ -287,9 +287,9 @@ Public Class Form1
 
 
                 ' False means overwrite rather than append.
-                Dim y = My.Computer.FileSystem.OpenTextFileWriter(FolderBrowserDialog.SelectedPath & "\frequency_manager_config.json", False)
-                y.WriteLine(strJSON.ToString)
-                y.Close()
+                Dim objWriter = My.Computer.FileSystem.OpenTextFileWriter(FolderBrowserDialog.SelectedPath & "\frequency_manager_config.json", False)
+                objWriter.WriteLine(strJSON.ToString)
+                objWriter.Close()
             Catch ex As Exception
                 MsgBox("File error! " & ex.Message, MsgBoxStyle.ApplicationModal, strAppTitle)
                 lblStatus.Text = "Status: Ready to Convert..."
@@ -355,9 +355,9 @@ Public Class Form1
                 End If
 
 
-                Dim y = My.Computer.FileSystem.OpenTextFileWriter(FolderBrowserDialog.SelectedPath & "\frequencies.xml", False)
-                y.WriteLine(strXML.ToString)
-                y.Close()
+                Dim objWriter = My.Computer.FileSystem.OpenTextFileWriter(FolderBrowserDialog.SelectedPath & "\frequencies.xml", False)
+                objWriter.WriteLine(strXML.ToString)
+                objWriter.Close()
             Catch ex As Exception
                 MsgBox("File error! " & ex.Message, MsgBoxStyle.ApplicationModal, strAppTitle)
                 lblStatus.Text = "Status: Ready to Convert..."
