@@ -79,14 +79,14 @@ Public Class Form1
                     lblStatus.Text = "Status: Loading JSON..."
                     lblStatus.Update()
 
-                    Dim objDoc As JObject = JObject.Parse(System.IO.File.ReadAllText(OpenFileDialog.FileName))("lists")
+                    Dim objLists As JObject = JObject.Parse(System.IO.File.ReadAllText(OpenFileDialog.FileName))("lists")
 
-                    If objDoc.Count > 0 Then
+                    If objLists.Count > 0 Then
                         blnInserting = True
-                        For Each objList As KeyValuePair(Of String, JToken) In objDoc
+                        For Each objList As KeyValuePair(Of String, JToken) In objLists
                             Dim strListname As String = objList.Key
-                            Dim objLists As JObject = objList.Value("bookmarks")
-                            For Each objEntry As KeyValuePair(Of String, JToken) In objLists
+                            Dim objBookmarks As JObject = objList.Value("bookmarks")
+                            For Each objEntry As KeyValuePair(Of String, JToken) In objBookmarks
                                 Dim strName As String = objEntry.Key
                                 Dim strBandwidth As String = objEntry.Value.selecttoken("bandwidth")
                                 Dim strFrequency As String = objEntry.Value.selecttoken("frequency")
