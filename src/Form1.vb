@@ -92,7 +92,7 @@ Public Class Form1
                                 Dim strFrequency As String = objEntry.Value.selecttoken("frequency")
                                 ' Numeric modes become names so that both formats show the same
                                 ' Band text in the grid.
-                                Dim strBand As String = getBandCodeByNumber(objEntry.Value.selecttoken("mode"))
+                                Dim strBand As String = getBandNameByNumber(objEntry.Value.selecttoken("mode"))
 
                                 dgEntries.Rows.Add(strListname, strName, strFrequency, strBand, strBandwidth)
                             Next
@@ -138,7 +138,7 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' This is the inverse of getBandCodeByNumber, so keep both tables in step. A name outside
+    ''' This is the inverse of getBandNameByNumber, so keep both tables in step. A name outside
     ''' these eight returns Nothing.
     ''' </summary>
     Function getBandCodeByString(strBand As String)
@@ -168,7 +168,7 @@ Public Class Form1
     ''' Codes 0 to 7 map to the same names used as DetectorType in the XML. Any other code returns
     ''' Nothing.
     ''' </summary>
-    Function getBandCodeByNumber(intBand As Int16)
+    Function getBandNameByNumber(intBand As Int16)
 
         Select Case intBand
             Case 0

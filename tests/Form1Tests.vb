@@ -19,11 +19,11 @@ Public Class Form1Tests
         Dim names() As String = {"NFM", "WFM", "AM", "DSB", "USB", "CW", "LSB", "RAW"}
         Using form As New Form1
             For code As Short = 0 To 7
-                Assert.Equal(names(code), form.getBandCodeByNumber(code))
+                Assert.Equal(names(code), form.getBandNameByNumber(code))
                 Assert.Equal(CInt(code), form.getBandCodeByString(names(code)))
             Next
             Assert.Null(form.getBandCodeByString("FM"))
-            Assert.Null(form.getBandCodeByNumber(8))
+            Assert.Null(form.getBandNameByNumber(8))
         End Using
     End Sub
 
