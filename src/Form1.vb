@@ -11,7 +11,6 @@ Imports Newtonsoft.Json.Linq
 ''' </summary>
 Public Class Form1
     Dim doc As New XmlDocument
-    Dim jdoc As String
 
     Dim strAppTitle As String = "SDR# <> SDR++ Frequency Converter"
     Dim blnInserting As Boolean = False
