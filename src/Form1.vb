@@ -61,8 +61,6 @@ Public Class Form1
                         lblNumEntries.Visible = True
 
                         btnConvert.Enabled = True
-                    Else
-                        btnConvert.Enabled = False
                     End If
 
                     blnInserting = False
@@ -106,8 +104,6 @@ Public Class Form1
                             lblNumEntries.Visible = True
 
                             btnConvert.Enabled = True
-                        Else
-                            btnConvert.Enabled = False
                         End If
 
                         blnInserting = False
